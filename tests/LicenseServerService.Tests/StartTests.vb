@@ -61,6 +61,29 @@ Public Class StartAndConnect
     End Sub
 
     <Fact>
+    Public Sub DroppedLink_ShowsNoConnection()
+        OpenConnected(Drawing)
+        Server.Dispose()
+        Server = Nothing
+        WaitFor(Function() Dashboard.lbConnectionStatus.Text = "No connection", "the dropped link")
+        Run(Sub()
+                Assert.False(Dashboard.tabRegister.Enabled Or Dashboard.grLicenseServerConnection.Enabled)
+                Assert.False(Green(Dashboard.picServer.Image))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UnreadableData_IsShownOnTheNextTabChange()
+        OpenConnected(Drawing)
+        Server.Type("LicenseTable=no table here")
+        WaitFor(Function() LicenseTable.SumLicenseFile Is Nothing, "the unreadable table")
+        ShowTab(Dashboard.tabConnect)
+        Assert.StartsWith("Data from License Server could not be read (LicenseTable)", TakeMessages().Single)
+        ShowTab(Dashboard.tabDashboard)
+        Assert.Empty(TakeMessages())
+    End Sub
+
+    <Fact>
     Public Sub EmptyLicenseTable_AsksToGoToTheLicenseTableTab()
         Answers.Enqueue("Yes")
         OpenConnected()

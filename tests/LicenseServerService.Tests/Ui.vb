@@ -74,18 +74,18 @@ Friend Module Ui
 
     ''' <summary>The texts of the message boxes shown since the last call.</summary>
     Public Function TakeMessages() As List(Of String)
-        SyncLock shown
-            Dim result As New List(Of String)(shown)
-            shown.Clear()
-            Return result
-        End SyncLock
+        Return Take(shown)
     End Function
 
     ''' <summary>Exceptions that reached the message loop since the last call.</summary>
     Public Function TakeErrors() As List(Of String)
-        SyncLock errors
-            Dim result As New List(Of String)(errors)
-            errors.Clear()
+        Return Take(errors)
+    End Function
+
+    Private Function Take(texts As List(Of String)) As List(Of String)
+        SyncLock texts
+            Dim result As New List(Of String)(texts)
+            texts.Clear()
             Return result
         End SyncLock
     End Function
