@@ -895,9 +895,9 @@ Public Class frmServer
                         If nFirst = nSecond Then
                             returnVal = 0
                         ElseIf nFirst > nSecond Then
-                            returnVal = -1
-                        Else
                             returnVal = 1
+                        Else
+                            returnVal = -1
                         End If
 
                     Else
@@ -1069,7 +1069,9 @@ Public Class frmServer
             Next
         Else
             For Each itm As ListViewItem In lvConnectedPCs.SelectedItems
-                ' Plain rows carry the client Id, which is mapped here to its PC Id.
+                ' Plain rows carry the client Id, which is mapped here to its PC Id. A row whose
+                ' client is no longer in clients has no PC to ask and is skipped.
+                If Not ServerLicensorX.clients.Contains(itm.Tag.ToString) Then Continue For
                 Dim id As String = ServerLicensorX.clients(itm.Tag.ToString).PcId
                 If Not allIDs.Contains(id) Then
                     allIDs.Add(id)

@@ -133,6 +133,13 @@ Public Class DashboardJobs
         Click(Dashboard.cmdRequestReturn)
         WaitFor(Function() ConsoleText.Contains("requested from PC U8"), "the requests")
         Assert.Equal(1, ConsoleText.Split({vbLf}, StringSplitOptions.None).Count(Function(l) l.Contains("requested from PC U7")))
+        ' Rows stay, greyed, once their clients have left the service's list (its state came with no table to list them).
+        For Each line In {"LicenseDllDisconnected=U8:S1|T", "LicenseTable=no table here", "ServerLicensor=Connected=T"}
+            Server.Type(line)
+        Next
+        WaitFor(Function() ServerLicensorX.ClientsCount = 0, "the service's state")
+        Click(Dashboard.cmdRequestReturn)
+        Assert.Equal("No PC selected", TakeMessages().Last)
     End Sub
 
     <Fact>
