@@ -11,7 +11,7 @@ Public Class frmServer
     Private mNewLicenseFile As LicenseFile 'License file just opened
     Private itemCounter As Integer
 
-    Private Const timeout2 As Integer = 10000 '10 seconds
+    Private Const replyTimeout As Integer = 10000 '10 seconds
 
 #Region "Events"
     Private Sub frmServer_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -24,7 +24,7 @@ Public Class frmServer
         Me.Text = FENROTOR_World_Name & " License Server Dashboard - Version " + My.Application.Info.Version.ToString
 
         'Initialize Timer for connect button
-        Dim t As New TimerAppendToControl(cmdConnect, "Time out. Can not connect to server.", timeout2, True, True, "")
+        Dim t As New TimerAppendToControl(cmdConnect, "Time out. Can not connect to server.", replyTimeout, True, True, "")
 
         'Populating port number to control
         For i As Integer = 1 To const_portnumber_maxRange
@@ -175,9 +175,8 @@ Public Class frmServer
         frmServerLicensorConnect = New frmConnecting
         With frmServerLicensorConnect
             .DefaultMessage = "Waiting for data from License Server ..."
-            ' 10000 matches timeout2. The dialog also closes on any service status change or
-            ' server disconnect.
-            .CloseAfter = 10000
+            ' The dialog also closes on any service status change or server disconnect.
+            .CloseAfter = replyTimeout
             .Show(Me)
         End With
     End Sub
@@ -276,7 +275,7 @@ Public Class frmServer
         ElseIf cmdRequestStart.Text = "Restart" Then
             If cbPortNumber.SelectedItem <> ServerLicensorX.PortNumber Then
                 'Timer: server does not reply to port change request
-                Dim timer As New TimerAppendToControl(cbPortNumber, "Server does not reply to PortNumber change request.", timeout2, True, False, "Request Change PortNumber")
+                Dim timer As New TimerAppendToControl(cbPortNumber, "Server does not reply to PortNumber change request.", replyTimeout, True, False, "Request Change PortNumber")
                 AddHandler timer.Elapsed, AddressOf cbPortNumber_Elapsed
                 timer.Start()
 
