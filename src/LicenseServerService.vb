@@ -279,23 +279,23 @@ Class connectedLicenseDLLX
         text = text.Substring(text.IndexOf("|") + 1) 'remove UIDPC:ServerApplicationID
         Active = text.Substring(0, 1) = "1"
         text = text.Substring(text.IndexOf("|") + 1) 'remove active
-        Dim xcond As Integer = text.IndexOf("|")
-        If xcond >= 0 Then
-            mUserName = text.Substring(xcond + 1)
-            text = text.Substring(0, xcond)
-            xcond = mUserName.IndexOf("|")
-            If xcond >= 0 Then
-                Dim test As String = mUserName.Substring(xcond + 1)
-                mUserName = mUserName.Substring(0, xcond)
+        Dim pipeIndex As Integer = text.IndexOf("|")
+        If pipeIndex >= 0 Then
+            mUserName = text.Substring(pipeIndex + 1)
+            text = text.Substring(0, pipeIndex)
+            pipeIndex = mUserName.IndexOf("|")
+            If pipeIndex >= 0 Then
+                Dim flag As String = mUserName.Substring(pipeIndex + 1)
+                mUserName = mUserName.Substring(0, pipeIndex)
                 ' Flag "1" makes PcId the host name, so CountPCs counts this instance by host.
-                If test = "1" Then SwitchIDPCToPCName()
+                If flag = "1" Then SwitchIDPCToPCName()
             End If
         Else
             mUserName = ""
         End If
 
-        Dim tlx As String() = text.Split(New Char() {";"c})
-        For Each l In tlx
+        Dim appcodes As String() = text.Split(New Char() {";"c})
+        For Each l In appcodes
             Try
                 If l <> "" Then
                     Add(l)

@@ -325,12 +325,12 @@ Public Class frmServer
         lvConnectedPCs_Contract.Items.Clear()
         For Each tmpClient As connectedLicenseDLLX In ServerLicensorX.clients
             ' Only instances whose app code is found in the license table are listed.
-            For Each instantID As String In tmpClient.mLicenseRowInstants
-                Dim ll As LicenseRow = LicenseTable.SumLicenseFile.GetLicenseRow(instantID)
+            For Each appcode As String In tmpClient.mLicenseRowInstants
+                Dim ll As LicenseRow = LicenseTable.SumLicenseFile.GetLicenseRow(appcode)
                 If ll IsNot Nothing Then
                     Dim appname As String = ll.AppName
                     Dim appver As String = ll.Version
-                    NewlyAdded(tmpClient, appname, instantID, appver)
+                    NewlyAdded(tmpClient, appname, appcode, appver)
                 End If
             Next
         Next
@@ -700,16 +700,16 @@ Public Class frmServer
         XProtocol.BrettCrypto.ShowErrorMessage()
 
 
-        Dim OS As New OpenFileDialog
-        OS.Filter = "License file|*.lic"
-        OS.FilterIndex = 0
-        OS.Title = "Select a License file"
-        OS.InitialDirectory = My.Application.Info.DirectoryPath
-        OS.RestoreDirectory = True
-        OS.Multiselect = False
+        Dim dlg As New OpenFileDialog
+        dlg.Filter = "License file|*.lic"
+        dlg.FilterIndex = 0
+        dlg.Title = "Select a License file"
+        dlg.InitialDirectory = My.Application.Info.DirectoryPath
+        dlg.RestoreDirectory = True
+        dlg.Multiselect = False
 
-        If OS.ShowDialog = DialogResult.OK Then
-            Dim FileString As String = OS.FileName
+        If dlg.ShowDialog = DialogResult.OK Then
+            Dim FileString As String = dlg.FileName
             ' The preview is cleared before opening, so after a failed open it stays empty.
             lvLicenseFile.Items.Clear()
             Try
@@ -976,12 +976,12 @@ Public Class frmServer
     End Sub
     Dim lvsorting As SortOrder
 
-    Dim frmsize As Boolean
+    Dim syncingColumnWidths As Boolean
     Private Sub lvConnectedPCs_ColumnWidthChanged(sender As Object, e As ColumnWidthChangedEventArgs) Handles lvConnectedPCs.ColumnWidthChanged, lvRejected.ColumnWidthChanged, lvConnectedPCs_Contract.ColumnWidthChanged
         ' Setting a width on the other lists raises this event again, and the flag stops that from
         ' recursing. Columns are matched by index, and an index that one list lacks is ignored.
-        If frmsize = False Then
-            frmsize = True
+        If syncingColumnWidths = False Then
+            syncingColumnWidths = True
             Dim envlv As ListView = DirectCast(sender, ListView)
             Dim wd As Integer = envlv.Columns(e.ColumnIndex).Width
             Try
@@ -992,7 +992,7 @@ Public Class frmServer
 
             End Try
 
-            frmsize = False
+            syncingColumnWidths = False
         End If
     End Sub
 
@@ -1043,11 +1043,11 @@ Public Class frmServer
     End Sub
 
     Private Sub cmdHelp_Click(sender As Object, e As EventArgs) Handles cmdHelp.Click
-        Dim mHelpPath As String = Path.Combine(My.Application.Info.DirectoryPath, "Help", "help.htm")
+        Dim helpPath As String = Path.Combine(My.Application.Info.DirectoryPath, "Help", "help.htm")
         Try
-            Process.Start(mHelpPath)
+            Process.Start(helpPath)
         Catch
-            MessageBoxShow("Can't open help file at: " + mHelpPath, Nothing)
+            MessageBoxShow("Can't open help file at: " + helpPath, Nothing)
         End Try
     End Sub
 
