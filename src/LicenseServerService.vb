@@ -119,7 +119,6 @@ Class LicenseFile
                 Dim dtitem As LicenseRow = Nothing
                 Dim items As String() = line.Split(New String() {"|"}, StringSplitOptions.None)
                 If items.Length >= 5 Then
-                    dtitem = Nothing
                     Try
                         dtitem = New LicenseRow(items(0), items(1), items(2), items(3), items(4).Trim.ToUpper.Equals("R"), Double.Parse(items(5)), Double.Parse(items(6)), Double.Parse(items(7)), Double.Parse(items(8)), False)
                     Catch ex As Exception
@@ -175,8 +174,7 @@ Class LicenseTable
         Dim sections As String() = LicenseTableData.Split(New String() {"@@@"}, StringSplitOptions.None)
         ' Only an exact "T" marks the table as modified.
         modified = sections(0) = "T"
-        Dim neotext As String = sections(1)
-        SumLicenseFile = New LicenseFile(neotext)
+        SumLicenseFile = New LicenseFile(sections(1))
     End Sub
     Public Shared Sub InitLicenseLeft(data As String)
         ' Each line is "appcode|left". Bad lines and unknown codes are ignored, and rows not

@@ -328,9 +328,7 @@ Public Class frmServer
             For Each appcode As String In tmpClient.mLicenseRowInstants
                 Dim ll As LicenseRow = LicenseTable.SumLicenseFile.GetLicenseRow(appcode)
                 If ll IsNot Nothing Then
-                    Dim appname As String = ll.AppName
-                    Dim appver As String = ll.Version
-                    NewlyAdded(tmpClient, appname, appcode, appver)
+                    NewlyAdded(tmpClient, ll.AppName, appcode, ll.Version)
                 End If
             Next
         Next
@@ -369,8 +367,7 @@ Public Class frmServer
     Private Sub GetConnected()
         If cmdRequestStart.InvokeRequired Then
             ' Invoke runs this handler again on the UI thread and waits for it to finish.
-            Dim x As New ServerLicensorX.GetConnectedEventHandler(AddressOf GetConnected)
-            cmdRequestStart.Invoke(x)
+            cmdRequestStart.Invoke(New ServerLicensorX.GetConnectedEventHandler(AddressOf GetConnected))
 
 
         Else
@@ -383,8 +380,7 @@ Public Class frmServer
 
     Private Sub GetDisconnected()
         If cmdRequestStart.InvokeRequired Then
-            Dim x As New ServerLicensorX.GetDisconnectedEventHandler(AddressOf GetDisconnected)
-            cmdRequestStart.Invoke(x)
+            cmdRequestStart.Invoke(New ServerLicensorX.GetDisconnectedEventHandler(AddressOf GetDisconnected))
         Else
 
             cmdRequestStart.Text = "Connect to Apps in Users PCs" 'Connect
@@ -553,7 +549,6 @@ Public Class frmServer
         For Each itm As ListViewItem In lvConnectedPCs_Contract.Items
             Dim id As String = CStr(itm.Tag)
             Dim appcode As String = CStr(itm.SubItems(3).Tag)
-            Dim sub1 As ListViewItem.ListViewSubItem = itm.SubItems(1)
 
             Dim pccount As Integer = 0
             ' Rows with blank text continue the PC above. They skip the instance count (pccount =
@@ -566,7 +561,7 @@ Public Class frmServer
                         pccount += 1
                     End If
                 Next
-                sub1.Text = pccount.ToString
+                itm.SubItems(1).Text = pccount.ToString
             End If
 
             ' A row stays only while at least one instance of that PC still holds its app code. A
@@ -676,7 +671,6 @@ Public Class frmServer
                 If itm.Tag = client.Id Then
                     If NoReturn Then
                         itm.ForeColor = Color.LightGray
-                        itm.SubItems(1).Text = itm.SubItems(1).Text
                     Else
                         lvConnectedPCs.Items.Remove(itm)
                         needLoop = True
@@ -709,11 +703,10 @@ Public Class frmServer
         dlg.Multiselect = False
 
         If dlg.ShowDialog = DialogResult.OK Then
-            Dim FileString As String = dlg.FileName
             ' The preview is cleared before opening, so after a failed open it stays empty.
             lvLicenseFile.Items.Clear()
             Try
-                Dim newLicense As LicenseFile = LicenseFile.Open(FileString, "")
+                Dim newLicense As LicenseFile = LicenseFile.Open(dlg.FileName, "")
 
                 mNewLicenseFile = newLicense
 
@@ -982,8 +975,7 @@ Public Class frmServer
         ' recursing. Columns are matched by index, and an index that one list lacks is ignored.
         If syncingColumnWidths = False Then
             syncingColumnWidths = True
-            Dim envlv As ListView = DirectCast(sender, ListView)
-            Dim wd As Integer = envlv.Columns(e.ColumnIndex).Width
+            Dim wd As Integer = DirectCast(sender, ListView).Columns(e.ColumnIndex).Width
             Try
                 lvConnectedPCs.Columns(e.ColumnIndex).Width = wd
                 lvRejected.Columns(e.ColumnIndex).Width = wd
@@ -1083,8 +1075,7 @@ Public Class frmServer
             Exit Sub
         End If
 
-        Dim res = MessageBox.Show(Me, "This will send restart request to selected PC(s). All licenses will be returned." + vbCrLf + "Are you sure to proceed ?" + vbCrLf + "Note: request might fail if a PC does not respond.", md_Commons.MessageBoxTitle, MessageBoxButtons.OKCancel)
-        If res = DialogResult.Cancel Then
+        If MessageBox.Show(Me, "This will send restart request to selected PC(s). All licenses will be returned." + vbCrLf + "Are you sure to proceed ?" + vbCrLf + "Note: request might fail if a PC does not respond.", md_Commons.MessageBoxTitle, MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
             Exit Sub
         End If
 
