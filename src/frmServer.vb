@@ -608,7 +608,7 @@ Public Class frmServer
         ' advances the colour, and blank rows keep their PC's colour. Five PCs get AliceBlue,
         ' Yellow, Ivory, Gold, AliceBlue.
         Dim i As Integer = 3
-        For Each itm As Object In lvConnectedPCs_Contract.Items
+        For Each itm As ListViewItem In lvConnectedPCs_Contract.Items
             If itm.Text <> "" Then
                 i += 1
             End If
@@ -818,9 +818,9 @@ Public Class frmServer
 
     Private Sub tabPages_SelectedIndexChanged(sender As Object, e As EventArgs) Handles tabPages.SelectedIndexChanged
         XProtocol.BrettCrypto.ShowErrorMessage()
-        ' Index 1 is the License Table tab. Any change to another tab, including one made from
-        ' code, asks once: Yes saves, No discards the changes through Reset.
-        If (tabPages.SelectedIndex <> 1) AndAlso (LicenseTable.modified) Then
+        ' Any change to a tab other than the License Table tab, including one made from code, asks
+        ' once: Yes saves, No discards the changes through Reset.
+        If (tabPages.SelectedTab IsNot tabRegister) AndAlso (LicenseTable.modified) Then
 
             If (MessageBox.Show(Me, "License Table has been changed. Do you want to save License Table ?", MessageBoxTitle, MessageBoxButtons.YesNo) = DialogResult.Yes) Then
                 LicenseTable.Save()
