@@ -65,6 +65,7 @@ Friend Module Ui
         ServerLicensorX.Connected = False
         ServerLicensorX.PortNumber = Nothing
         ServerLicensorX.ServerComNumber = Nothing
+        XProtocol.BrettCrypto.PendingError = ""
         For Each handlers In GetType(ServerLicensorX).GetFields(BindingFlags.NonPublic Or BindingFlags.Static).Where(Function(f) f.Name.EndsWith("Event"))
             handlers.SetValue(Nothing, Nothing)
         Next
