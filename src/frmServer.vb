@@ -78,8 +78,7 @@ Public Class frmServer
 #Region "Dashboard Connector"
 
     Private Sub cmdBrowseServerPath_Click(sender As Object, e As EventArgs) Handles cmdBrowseServerPath.Click
-        Dim dlg As Ookii.Dialogs.VistaFolderBrowserDialog
-        dlg = New Ookii.Dialogs.VistaFolderBrowserDialog
+        Dim dlg As New Ookii.Dialogs.VistaFolderBrowserDialog
 
         Try
             ' A path the dialog rejects is ignored so the dialog still opens.
