@@ -325,9 +325,9 @@ Public Class frmServer
         For Each tmpClient As connectedLicenseDLLX In ServerLicensorX.clients
             ' Only instances whose app code is found in the license table are listed.
             For Each appcode As String In tmpClient.mLicenseRowInstants
-                Dim ll As LicenseRow = LicenseTable.SumLicenseFile.GetLicenseRow(appcode)
-                If ll IsNot Nothing Then
-                    NewlyAdded(tmpClient, ll.AppName, appcode, ll.Version)
+                Dim row As LicenseRow = LicenseTable.SumLicenseFile.GetLicenseRow(appcode)
+                If row IsNot Nothing Then
+                    NewlyAdded(tmpClient, row.AppName, appcode, row.Version)
                 End If
             Next
         Next
